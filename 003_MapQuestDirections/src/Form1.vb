@@ -1,0 +1,188 @@
+Imports nsoftware.IPWorks
+
+Public Class Directions
+    Public Function FindAStreetAddress() As String
+        Dim A As String
+        Dim Z As New GetMyAddress
+        Z.ShowDialog()
+        A = Z.MyStreetAddressIs.ToString
+        Z = Nothing
+
+        Return A
+
+    End Function
+    ''' <summary>
+    ''' Returns "Time T|Miles M|" then each instruction followed by "|", "Error" when the status is
+    ''' not OK, the raw response when nothing was collected, or an exception message.
+    ''' </summary>
+    Public Function GetDirections(ByVal StartingPoint As String, ByVal EndPoint As String) As String
+        Dim Answer As String
+        Try
+            Dim myHttpWebRequest As System.Net.HttpWebRequest
+            Dim myHttpWebResponse As System.Net.HttpWebResponse
+            Dim myStreamReader As System.IO.StreamReader
+            Dim I As Integer
+            Dim Results As String
+            Dim OneStep As String() = Nothing
+            Dim Rte As String
+            Dim MilesValue As Single
+            Dim TimeValue As Single
+            Dim textf As String
+            Dim sub1 As String
+            Dim y As Integer
+            Dim x As Integer
+            Dim j As Integer
+            Dim k As Integer
+            Dim m As Integer
+            Dim t As Integer
+            Dim details As Integer
+
+            Dim sdirURL As String
+            Dim key As String
+            StartingPoint = Replace(StartingPoint, " ", "+")
+            EndPoint = Replace(EndPoint, " ", "+")
+
+            key = "YOUR_GOOGLE_MAPS_API_KEY"
+            sdirURL = "https://maps.googleapis.com/maps/api/directions/xml?origin=" & StartingPoint & "&destination=" & EndPoint & "&key=" & key
+
+            myHttpWebRequest = CType(System.Net.HttpWebRequest.Create(sdirURL), System.Net.HttpWebRequest)
+
+
+            myHttpWebResponse = CType(myHttpWebRequest.GetResponse(), System.Net.HttpWebResponse)
+            myStreamReader = New System.IO.StreamReader(myHttpWebResponse.GetResponseStream())
+            Results = myStreamReader.ReadToEnd()
+
+
+            'with xml element parse as 1. add directions to string, 2. add up drive times and add to total drive time and distances
+            Dim xmlp As New nsoftware.IPWorks.Xmlp
+            xmlp.Reset()
+            Answer = ""
+            Rte = ""
+            TimeValue = 0
+            MilesValue = 0
+
+            xmlp.Input(Results)
+            xmlp.XPath = "/"
+            textf = xmlp.XElement
+            xmlp.XPath = "/" & textf
+            details = xmlp.XChildren.Count
+            For x = 1 To details
+                ' Each "[n]" selects the n-th child, starting at 1.
+                xmlp.XPath = "/" & textf & "/[" & x & "]"
+                If UCase(xmlp.XElement) = "STATUS" Then
+                    If xmlp.XText <> "OK" Then
+                        Answer = "Error"
+                        Return Answer
+                    End If
+                End If
+                If UCase(xmlp.XElement) = "ROUTE" Then
+                    ' Reusing details is harmless because the outer For bound was already
+                    ' evaluated once when that loop began.
+                    details = xmlp.XChildren.Count
+                    For y = 1 To details
+                        xmlp.XPath = "/" & textf & "/[" & x & "]/[" & y & "]"
+
+                        If UCase(xmlp.XElement) = "LEG" Then
+
+                            j = xmlp.XChildren.Count
+                            For k = 1 To j
+                                xmlp.XPath = "/" & textf & "/[" & x & "]/[" & y & "]/[" & k & "]"
+
+                                If UCase(xmlp.XElement) = "STEP" Then
+
+                                    t = xmlp.XChildren.Count
+
+                                    For m = 1 To t
+
+                                        xmlp.XPath = "/" & textf & "/[" & x & "]/[" & y & "]/[" & k & "]/[" & m & "]"
+                                        If UCase(xmlp.XElement) = "HTML_INSTRUCTIONS" Then
+                                            ' Spaces stand in for the bold tags so the words on
+                                            ' each side do not run together.
+                                            sub1 = Replace(xmlp.XText, "<b>", " ")
+                                            sub1 = Replace(sub1, "</b>", " ")
+                                            Answer = Answer & sub1 & "|"
+
+                                        End If
+                                        If UCase(xmlp.XElement) = "DURATION" Then
+                                            ' A duration is added only when it has child content.
+                                            If xmlp.XSubTree > "" Then
+                                                xmlp.XPath = "/" & textf & "/[" & x & "]/[" & y & "]/[" & k & "]/[" & m & "]" & "/Text"
+                                                Answer = Answer & xmlp.XText & "|"
+                                            End If
+                                        End If
+                                        If UCase(xmlp.XElement) = "DISTANCE" Then
+                                            xmlp.XPath = "/" & textf & "/[" & x & "]/[" & y & "]/[" & k & "]/[" & m & "]" & "/Text"
+                                            Answer = Answer & xmlp.XText & "|"
+
+                                        End If
+                                    Next
+                                End If
+                            Next
+                        End If
+                    Next
+                End If
+            Next
+            xmlp = Nothing
+
+            Rte = ""
+            ' Nothing was parsed, so the raw response is returned for inspection.
+            If Answer = "" Then
+                Answer = Results
+                Return Answer
+            End If
+            OneStep = Split(Answer, "|")
+            ' Stops one short because Answer ends with "|", so the last split piece is empty.
+            For I = 0 To UBound(OneStep) - 1
+                ' Durations ("mins") and distances ("mi") both contain "mi", so the inner test
+                ' separates them; any piece containing "mi" never reaches the route text.
+                If InStr(OneStep(I), "mi") > 0 Then
+
+                    If (InStr(OneStep(I), "min")) > 0 Then
+                        ' Val reads the leading number up to the first space: "12 mins" adds 12
+                        ' and "0.3 mi" adds 0.3; a piece with no space adds 0.
+                        TimeValue = TimeValue + Val(Mid(OneStep(I), 1, InStr(OneStep(I), " ")))
+                    Else
+                        MilesValue = MilesValue + Val(Mid(OneStep(I), 1, InStr(OneStep(I), " ")))
+                    End If
+                Else
+
+                    If InStr(OneStep(I), "<div") = 0 Then
+                        Rte = Rte & OneStep(I) & "|"
+                    Else
+                        ' Drops everything from the first "<div" onward, keeping only the main
+                        ' instruction.
+                        Rte = Rte & Left(OneStep(I), InStr(OneStep(I), "<div") - 1) & "|"
+                    End If
+                End If
+            Next
+            Answer = "Time " & TimeValue & "|Miles " & MilesValue & "|" & Rte
+        Catch ex As Exception
+            ' Failures come back as text in place of the route, so the caller never sees an
+            ' exception.
+            Answer = ex.Message
+        End Try
+        Return Answer
+    End Function
+End Class
+Public Class Form1
+
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        TextBox2.Text = "100 Sample St. Springfield, ST 00001"
+        TextBox3.Text = "200 Example Ave. Springfield, ST 00002"
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Dim Dir As Directions
+        Dir = New Directions
+        TextBox4.Text = Dir.GetDirections(TextBox2.Text, TextBox3.Text)
+        Dir = Nothing
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Dim Dir As New Directions
+        Dim st As String
+        st = Dir.FindAStreetAddress
+        Dir = Nothing
+    End Sub
+End Class
