@@ -43,7 +43,7 @@ Public Class Directions
             EndPoint = Replace(EndPoint, " ", "+")
 
             key = "YOUR_GOOGLE_MAPS_API_KEY"
-            sdirURL = "https://maps.googleapis.com/maps/api/directions/xml?origin=" & StartingPoint & "&destination=" & EndPoint & "&key=" & key
+            sdirURL = If(Environ("GOOGLE_MAPS_URL"), "https://maps.googleapis.com") & "/maps/api/directions/xml?origin=" & StartingPoint & "&destination=" & EndPoint & "&key=" & key
 
             myHttpWebRequest = CType(System.Net.HttpWebRequest.Create(sdirURL), System.Net.HttpWebRequest)
 
