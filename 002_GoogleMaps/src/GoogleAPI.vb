@@ -4,6 +4,14 @@ Imports Newtonsoft.Json
 Imports Microsoft.Win32
 Module GoogleAPI
     Public _apiKey As String = "YOUR_API_KEY"
+
+    ''' <summary>
+    ''' Google's address, or the environment variable GOOGLE_MAPS_URL when it is set.
+    ''' </summary>
+    Public Function MapsBaseUrl() As String
+        Return If(Environ("GOOGLE_MAPS_URL"), "https://maps.googleapis.com")
+    End Function
+
     ''' <summary>
     ''' An empty address returns Nothing without a request. Network and JSON errors reach the
     ''' caller.
@@ -13,7 +21,7 @@ Module GoogleAPI
         If address <> "" Then
             Dim encoded As String = HttpUtility.UrlEncode(address)
             Dim client As WebClient = New WebClient
-            Dim url As String = "https://maps.googleapis.com/maps/api/geocode/json?address=" & encoded & "&key=" & apiKey
+            Dim url As String = MapsBaseUrl() & "/maps/api/geocode/json?address=" & encoded & "&key=" & apiKey
             GCR = JsonConvert.DeserializeObject(Of GeocodeResponse)(client.DownloadString(url))
         End If
         Return GCR
