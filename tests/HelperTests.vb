@@ -20,7 +20,7 @@ Public Class HelperTests
             Assert.Equal("", read("<a"))
             Assert.Equal("", read("open"))
         Next
-        Assert.Equal("<r><a>hi there</a><open>x</r>", parser.xml)
+        Assert.Equal("<r><a>new</a><open>x</r>", parser.xml)
     End Sub
 
     <Fact>

@@ -25,9 +25,10 @@ Public Class xmlParse
                 If pos1 = 0 Then 'not found
                     XMLValueChange = ""
                 Else
-                    ' Same extraction as token; x itself is never changed.
+                    ' Same extraction as token; the old value is returned and NewValue takes its place in x.
                     tnam = "</" & TagName & ">" : pos2 = InStr(pos1, x, tnam) : pos3 = pos1 + Len(tnam) - 1
                     XMLValueChange = Mid$(x, pos3, pos2 - pos3)
+                    x = Left(x, pos3 - 1) & NewValue & Mid$(x, pos2)
                 End If
             End If
         Catch

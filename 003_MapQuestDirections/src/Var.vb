@@ -49,6 +49,7 @@ Public Class xmlParse
                 tokenstartpos = startpos + Len(TagName) - 1
                 tokenendpos = endpos
                 XMLValueChange = Mid(x, tokenstartpos, tokenendpos - tokenstartpos)
+                x = Left(x, tokenstartpos - 1) & NewValue & Mid(x, tokenendpos)
             End If
         Catch
             XMLValueChange = ""
