@@ -21,6 +21,11 @@ Public Class MapQuestDirectionsTests
             Assert.Equal("200 Example Ave. Springfield, ST 00002", form.TextBox3.Text)
             Assert.Equal("Time 6|Miles 3|Head  north  on  Sample St. Springfield |Turn  right  onto  Example Ave. Springfield |Continue on  Example Ave. Springfield |", Route(form))
 
+            form.TextBox2.Text = "100 Smith St. #4 Springfield, ST 00001"
+            Assert.Equal("Time 6|Miles 3|Head  north  on  Smith St. #4 Springfield |Turn  right  onto  Example Ave. Springfield |Continue on  Example Ave. Springfield |", Route(form))
+            form.TextBox3.Text = "100 Example Ave. Springfield, ST 10001"
+            Assert.StartsWith("Time 276|Miles 138.2|", Route(form))
+
             form.TextBox3.Text = "200 Example Ave. Springfield"
             Assert.Equal("Error", Route(form))
         End Using

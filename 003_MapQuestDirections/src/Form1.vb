@@ -36,11 +36,13 @@ Public Class Directions
             Dim m As Integer
             Dim t As Integer
             Dim details As Integer
+            Dim Words As String()
+            Dim n As Integer
 
             Dim sdirURL As String
             Dim key As String
-            StartingPoint = Replace(StartingPoint, " ", "+")
-            EndPoint = Replace(EndPoint, " ", "+")
+            StartingPoint = System.Net.WebUtility.UrlEncode(StartingPoint)
+            EndPoint = System.Net.WebUtility.UrlEncode(EndPoint)
 
             key = "YOUR_GOOGLE_MAPS_API_KEY"
             sdirURL = If(Environ("GOOGLE_MAPS_URL"), "https://maps.googleapis.com") & "/maps/api/directions/xml?origin=" & StartingPoint & "&destination=" & EndPoint & "&key=" & key
@@ -133,16 +135,19 @@ Public Class Directions
             OneStep = Split(Answer, "|")
             ' Stops one short because Answer ends with "|", so the last split piece is empty.
             For I = 0 To UBound(OneStep) - 1
-                ' Durations ("mins") and distances ("mi") both contain "mi", so the inner test
-                ' separates them; any piece containing "mi" never reaches the route text.
-                If InStr(OneStep(I), "mi") > 0 Then
+                ' A number followed by a unit is a duration ("1 hour 12 mins") or a distance
+                ' ("0.3 mi", "500 ft"); any other piece is an instruction for the route text.
+                If OneStep(I) Like "#* min*" Or OneStep(I) Like "#* hour*" Or OneStep(I) Like "#* mi" Or OneStep(I) Like "#* ft" Then
 
-                    If (InStr(OneStep(I), "min")) > 0 Then
-                        ' Val reads the leading number up to the first space: "12 mins" adds 12
-                        ' and "0.3 mi" adds 0.3; a piece with no space adds 0.
-                        TimeValue = TimeValue + Val(Mid(OneStep(I), 1, InStr(OneStep(I), " ")))
+                    If OneStep(I) Like "#* min*" Or OneStep(I) Like "#* hour*" Then
+                        ' Each number is read with the unit after it: "1 hour 12 mins" adds 72.
+                        Words = Split(OneStep(I), " ")
+                        For n = 0 To UBound(Words) - 1 Step 2
+                            TimeValue = TimeValue + Val(Words(n)) * If(Words(n + 1) Like "hour*", 60, 1)
+                        Next
                     Else
-                        MilesValue = MilesValue + Val(Mid(OneStep(I), 1, InStr(OneStep(I), " ")))
+                        ' Val reads the leading number up to the first space; feet become miles.
+                        MilesValue = MilesValue + Val(Mid(OneStep(I), 1, InStr(OneStep(I), " "))) / If(OneStep(I) Like "* ft", 5280, 1)
                     End If
                 Else
 

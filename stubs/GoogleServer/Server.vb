@@ -91,9 +91,15 @@ Public Module Server
         For i = 0 To 2
             ' Thirty miles an hour: two minutes a mile, at least one minute a step.
             Dim minutes = Math.Max(1, CInt(Math.Round(parts(i) * 0.2)))
-            xml.AppendFormat(Inv, "<step><html_instructions>{0}</html_instructions><duration><value>{1}</value><text>{2} min{3}</text></duration><distance><value>{4}</value><text>{5:0.0} mi</text></distance></step>",
-                             System.Security.SecurityElement.Escape(texts(i)), minutes * 60, minutes, If(minutes = 1, "", "s"), CInt(parts(i) * 160.934), parts(i) / 10)
+            Dim duration = If(minutes < 60, Count(minutes, "min"), Count(minutes \ 60, "hour") & If(minutes Mod 60 = 0, "", " " & Count(minutes Mod 60, "min")))
+            xml.AppendFormat(Inv, "<step><html_instructions>{0}</html_instructions><duration><value>{1}</value><text>{2}</text></duration><distance><value>{3}</value><text>{4:0.0} mi</text></distance></step>",
+                             System.Security.SecurityElement.Escape(texts(i)), minutes * 60, duration, CInt(parts(i) * 160.934), parts(i) / 10)
         Next
         Return xml.Append("</leg></route></DirectionsResponse>").ToString()
+    End Function
+
+    ''' <summary>"1 min", "2 hours": the number, then the unit with an "s" unless the number is 1.</summary>
+    Private Function Count(ByVal number As Integer, ByVal unit As String) As String
+        Return number & " " & unit & If(number = 1, "", "s")
     End Function
 End Module
