@@ -161,12 +161,12 @@ Public Class AddressSelector
                     iconStream = executingAssembly.GetManifestResourceStream("GoogleMaps.selected_" & Chr(intLetter) & ".png")
                 End If
 
-                Using io As New MemoryStream
-                    Dim png As Bitmap = New Bitmap(iconStream)
+                Using io As New MemoryStream, png As New Bitmap(iconStream)
                     png.Save(io, Imaging.ImageFormat.Png)
                     Dim strURI As String = "data:image/png;base64," & Convert.ToBase64String(io.ToArray)
                     Map.LoadIcon(strURI, intSelect = 2)
                 End Using
+                iconStream.Dispose()
 
             Next
         Next

@@ -23,6 +23,7 @@ Module GoogleAPI
             Dim client As WebClient = New WebClient
             Dim url As String = MapsBaseUrl() & "/maps/api/geocode/json?address=" & encoded & "&key=" & apiKey
             GCR = JsonConvert.DeserializeObject(Of GeocodeResponse)(client.DownloadString(url))
+            client.Dispose()
         End If
         Return GCR
     End Function
@@ -33,7 +34,9 @@ Module GoogleAPI
     ''' rights.
     ''' </summary>
     Public Sub CreateRegisteryKey(SubKey As String, SubKeyValue As Object)
-        Registry.LocalMachine.OpenSubKey("Software", True).CreateSubKey("Pelrotia\" & SubKey).SetValue(SubKey, SubKeyValue)
+        Using SoftwareKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software", True), ValueKey As RegistryKey = SoftwareKey.CreateSubKey("Pelrotia\" & SubKey)
+            ValueKey.SetValue(SubKey, SubKeyValue)
+        End Using
     End Sub
 
     Public Function ReadMachineKey(KeyName As String)
@@ -44,6 +47,7 @@ Module GoogleAPI
         RegKey = RegKey.OpenSubKey("Software\Pelrotia\" & KeyName)
         If RegKey IsNot Nothing Then
             ReadMachineKey = RegKey.GetValue(KeyName)
+            RegKey.Close()
         End If
         RegKey = Nothing
         Exit Function

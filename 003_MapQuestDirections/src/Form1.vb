@@ -6,6 +6,7 @@ Public Class Directions
         Dim Z As New GetMyAddress
         Z.ShowDialog()
         A = Z.MyStreetAddressIs.ToString
+        Z.Dispose()
         Z = Nothing
 
         Return A
@@ -53,6 +54,8 @@ Public Class Directions
             myHttpWebResponse = CType(myHttpWebRequest.GetResponse(), System.Net.HttpWebResponse)
             myStreamReader = New System.IO.StreamReader(myHttpWebResponse.GetResponseStream())
             Results = myStreamReader.ReadToEnd()
+            myStreamReader.Close()
+            myHttpWebResponse.Close()
 
 
             'with xml element parse as 1. add directions to string, 2. add up drive times and add to total drive time and distances
