@@ -1,12 +1,12 @@
 Imports System.IO
 Imports Xunit
 
-''' <summary>Part 001 and part 003 each hold their own Var and xmlParse; every case runs on both.</summary>
+''' <summary>MSaleDirections and MapQuestDirections each hold their own Var and xmlParse; every case runs on both.</summary>
 Public Class HelperTests
-    Public Shared ReadOnly Parts As New TheoryData(Of String) From {"001", "003"}
+    Public Shared ReadOnly Parts As New TheoryData(Of String) From {"MSaleDirections", "MapQuestDirections"}
 
     Private Shared Function NewParser(part As String, xml As String) As Object
-        Dim parser As Object = If(part = "001", New MSaleDirections.xmlParse, New MapQuestDirections.xmlParse)
+        Dim parser As Object = If(part = "MSaleDirections", New MSaleDirections.xmlParse, New MapQuestDirections.xmlParse)
         parser.xml = xml
         Return parser
     End Function
@@ -32,7 +32,7 @@ Public Class HelperTests
     <Theory, MemberData(NameOf(Parts))>
     Public Sub LogTxtAppendsADatedLine(part As String)
         Dim text = "logged " & Guid.NewGuid().ToString()
-        If part = "001" Then MSaleDirections.Var.LogTxt(text) Else MapQuestDirections.Var.LogTxt(text)
+        If part = "MSaleDirections" Then MSaleDirections.Var.LogTxt(text) Else MapQuestDirections.Var.LogTxt(text)
         Dim folder = New Microsoft.VisualBasic.ApplicationServices.ApplicationBase().Info.DirectoryPath
         Dim lastLine = File.ReadAllLines(Path.Combine(folder, "MapQuest.Log")).Last()
         Assert.EndsWith(" " & text, lastLine)
