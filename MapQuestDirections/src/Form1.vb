@@ -2,14 +2,14 @@ Imports nsoftware.IPWorks
 
 Public Class Directions
     Public Function FindAStreetAddress() As String
-        Dim A As String
-        Dim Z As New GetMyAddress
-        Z.ShowDialog()
-        A = Z.MyStreetAddressIs.ToString
-        Z.Dispose()
-        Z = Nothing
+        Dim StreetAddress As String
+        Dim AddressDialog As New GetMyAddress
+        AddressDialog.ShowDialog()
+        StreetAddress = AddressDialog.MyStreetAddressIs
+        AddressDialog.Dispose()
+        AddressDialog = Nothing
 
-        Return A
+        Return StreetAddress
 
     End Function
     ''' <summary>
@@ -28,15 +28,15 @@ Public Class Directions
             Dim Rte As String
             Dim MilesValue As Single
             Dim TimeValue As Single
-            Dim textf As String
-            Dim sub1 As String
+            Dim RootElement As String
+            Dim Instruction As String
             Dim y As Integer
             Dim x As Integer
             Dim j As Integer
             Dim k As Integer
             Dim m As Integer
             Dim t As Integer
-            Dim details As Integer
+            Dim ChildCount As Integer
             Dim Words As String()
             Dim n As Integer
 
@@ -68,12 +68,12 @@ Public Class Directions
 
             xmlp.Input(Results)
             xmlp.XPath = "/"
-            textf = xmlp.XElement
-            xmlp.XPath = "/" & textf
-            details = xmlp.XChildren.Count
-            For x = 1 To details
+            RootElement = xmlp.XElement
+            xmlp.XPath = "/" & RootElement
+            ChildCount = xmlp.XChildren.Count
+            For x = 1 To ChildCount
                 ' Each "[n]" selects the n-th child, starting at 1.
-                xmlp.XPath = "/" & textf & "/[" & x & "]"
+                xmlp.XPath = "/" & RootElement & "/[" & x & "]"
                 If UCase(xmlp.XElement) = "STATUS" Then
                     If xmlp.XText <> "OK" Then
                         Answer = "Error"
@@ -81,17 +81,17 @@ Public Class Directions
                     End If
                 End If
                 If UCase(xmlp.XElement) = "ROUTE" Then
-                    ' Reusing details is harmless because the outer For bound was already
+                    ' Reusing ChildCount is harmless because the outer For bound was already
                     ' evaluated once when that loop began.
-                    details = xmlp.XChildren.Count
-                    For y = 1 To details
-                        xmlp.XPath = "/" & textf & "/[" & x & "]/[" & y & "]"
+                    ChildCount = xmlp.XChildren.Count
+                    For y = 1 To ChildCount
+                        xmlp.XPath = "/" & RootElement & "/[" & x & "]/[" & y & "]"
 
                         If UCase(xmlp.XElement) = "LEG" Then
 
                             j = xmlp.XChildren.Count
                             For k = 1 To j
-                                xmlp.XPath = "/" & textf & "/[" & x & "]/[" & y & "]/[" & k & "]"
+                                xmlp.XPath = "/" & RootElement & "/[" & x & "]/[" & y & "]/[" & k & "]"
 
                                 If UCase(xmlp.XElement) = "STEP" Then
 
@@ -99,24 +99,24 @@ Public Class Directions
 
                                     For m = 1 To t
 
-                                        xmlp.XPath = "/" & textf & "/[" & x & "]/[" & y & "]/[" & k & "]/[" & m & "]"
+                                        xmlp.XPath = "/" & RootElement & "/[" & x & "]/[" & y & "]/[" & k & "]/[" & m & "]"
                                         If UCase(xmlp.XElement) = "HTML_INSTRUCTIONS" Then
                                             ' Spaces stand in for the bold tags so the words on
                                             ' each side do not run together.
-                                            sub1 = Replace(xmlp.XText, "<b>", " ")
-                                            sub1 = Replace(sub1, "</b>", " ")
-                                            Answer = Answer & sub1 & "|"
+                                            Instruction = Replace(xmlp.XText, "<b>", " ")
+                                            Instruction = Replace(Instruction, "</b>", " ")
+                                            Answer = Answer & Instruction & "|"
 
                                         End If
                                         If UCase(xmlp.XElement) = "DURATION" Then
                                             ' A duration is added only when it has child content.
                                             If xmlp.XSubTree > "" Then
-                                                xmlp.XPath = "/" & textf & "/[" & x & "]/[" & y & "]/[" & k & "]/[" & m & "]" & "/Text"
+                                                xmlp.XPath = "/" & RootElement & "/[" & x & "]/[" & y & "]/[" & k & "]/[" & m & "]" & "/Text"
                                                 Answer = Answer & xmlp.XText & "|"
                                             End If
                                         End If
                                         If UCase(xmlp.XElement) = "DISTANCE" Then
-                                            xmlp.XPath = "/" & textf & "/[" & x & "]/[" & y & "]/[" & k & "]/[" & m & "]" & "/Text"
+                                            xmlp.XPath = "/" & RootElement & "/[" & x & "]/[" & y & "]/[" & k & "]/[" & m & "]" & "/Text"
                                             Answer = Answer & xmlp.XText & "|"
 
                                         End If

@@ -2,11 +2,11 @@ Module Var
     Public Sub LogTxt(ByRef IncommingText As String)
         ' Any failure to open or write is ignored, so logging never raises to the caller.
         On Error Resume Next
-        Dim FreeFile As Short = 0
-        FreeFile = Microsoft.VisualBasic.FileSystem.FreeFile()
-        FileOpen(FreeFile, My.Application.Info.DirectoryPath + "\MapQuest.Log", OpenMode.Append)
-        PrintLine(FreeFile, Now + " " + IncommingText)
-        FileClose(FreeFile)
+        Dim FileNumber As Short = 0
+        FileNumber = FreeFile()
+        FileOpen(FileNumber, My.Application.Info.DirectoryPath + "\MapQuest.Log", OpenMode.Append)
+        PrintLine(FileNumber, Now + " " + IncommingText)
+        FileClose(FileNumber)
     End Sub
 
     Public Function ReturnMessage(ByVal InMessage As String, ByVal Parse As String) As String
@@ -22,8 +22,7 @@ Public Class xmlParse
     Dim x As String
     Public Property xml() As String
         Get
-            Dim ReturnData As String = x
-            Return ReturnData
+            Return x
         End Get
         Set(ByVal Value As String)
             x = Value
