@@ -115,7 +115,7 @@ Public Class AddressSelector
     ''' geocoding them.
     ''' </summary>
     Private Sub AddressSelector_Shown(sender As Object, e As EventArgs) Handles Me.Shown
-        Map = New GoogleMapControl(_apiKey, 13, Constants.Lng, Constants.Lat, [GoogleMapControl].GoogleMapType.RoadMap)
+        Map = New GoogleMapControl(_apiKey, 13, Constants.Lng, Constants.Lat, GoogleMapControl.GoogleMapType.RoadMap)
         Map.Dock = DockStyle.Fill
         SplitContainer1.Panel1.Controls.Add(Map)
     End Sub

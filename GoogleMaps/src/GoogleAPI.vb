@@ -41,7 +41,7 @@ Module GoogleAPI
 
     Public Function ReadMachineKey(KeyName As String)
         ' Any failure, including a missing key, returns Nothing.
-        On Error GoTo L0
+        On Error GoTo ReadFailed
         ReadMachineKey = Nothing
         Dim RegKey As RegistryKey = Registry.LocalMachine
         RegKey = RegKey.OpenSubKey("Software\Pelrotia\" & KeyName)
@@ -52,7 +52,7 @@ Module GoogleAPI
         RegKey = Nothing
         Exit Function
 
-L0:
+ReadFailed:
         Return Nothing
     End Function
 
